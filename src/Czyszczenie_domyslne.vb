@@ -344,12 +344,12 @@ Public Class Czyszczenie_domyslne
                                    ' A file already gone since the scan is counted neither as
                                    ' deleted nor as skipped.
                                    If System.IO.File.Exists(f) Then
-                                       Dim fi As New System.IO.FileInfo(f)
+                                       Dim length As Long = New System.IO.FileInfo(f).Length
                                        ' Attributes are reset to Normal so that File.Delete also
                                        ' succeeds on read-only files.
                                        System.IO.File.SetAttributes(f, System.IO.FileAttributes.Normal)
                                        System.IO.File.Delete(f)
-                                       System.Threading.Interlocked.Add(deletedBytes, fi.Length)
+                                       System.Threading.Interlocked.Add(deletedBytes, length)
                                        System.Threading.Interlocked.Increment(deletedFiles)
                                    End If
                                Catch ex As Exception

@@ -55,4 +55,67 @@ Public Class CzyszczenieDomyslneTests
         Assert.Equal("Brak plików do analizy", form.lblStatus.Text)
     End Sub
 
+    Private Sub Clean(Optional answer As DialogResult = DialogResult.OK)
+        ClickAndWait(form.btnClean, Function() form.btnClean.Enabled, answer)
+    End Sub
+
+    <Fact>
+    Public Sub CleanDeletesTheListedFilesAndEmptiesTheTrash()
+        Dim temp = OwnTemp()
+        Dim files = {OldFile(temp, "a.tmp", 1024 * 1024), OldFile(temp, "b.tmp", 512 * 1024)}
+        ' The Recycle Bin stand-in empties the trash under XDG_DATA_HOME, here the test's own.
+        Dim data = Path.Combine(temp, "dane")
+        Dim trashed = Path.Combine(data, "Trash", "files", "kosz.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(trashed))
+        File.WriteAllText(trashed, "x")
+        planted.AddRange(files.Append(data))
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", data)
+        Scan()
+        form.chkRecycleBin.Checked = True
+
+        Clean()
+
+        Assert.All(files, Sub(f) Assert.False(File.Exists(f)))
+        Assert.False(File.Exists(trashed))
+        Assert.Equal($"Gotowe: Usunięto plików: 2{vbCrLf}Pominięto plików (w użyciu): 0{vbCrLf}Odzyskano miejsca: {1.5} MB", Assert.Single(Messages))
+        Assert.Empty(form.ListView1.Items)
+    End Sub
+
+    <Fact>
+    Public Sub CleanWithAnEmptyListAndNoRecycleBinDeletesNothing()
+        Dim kept = OldFile(OwnTemp(), "a.tmp", 10)
+        planted.Add(kept)
+        form.chkRecycleBin.Checked = False
+
+        Clean()
+
+        Assert.Equal("Informacja: Brak plików do usunięcia.", Assert.Single(Messages))
+        Assert.True(File.Exists(kept))
+    End Sub
+
+    <Fact>
+    Public Sub CancelAtTheRunningBrowserPromptKeepsEveryFile()
+        Dim temp = OwnTemp()
+        Dim kept = OldFile(temp, "a.tmp", 10)
+        planted.Add(kept)
+        Scan()
+        ' A copy of sleep under Chrome's process name stands for the running browser.
+        Dim chrome = Path.Combine(temp, "chrome")
+        File.Copy("/bin/sleep", chrome)
+        planted.Add(chrome)
+        form.chkChrome.Checked = True
+        Using browser = Process.Start(chrome, "60")
+            Try
+                Clean(DialogResult.Cancel)
+            Finally
+                browser.Kill()
+                browser.WaitForExit()
+            End Try
+        End Using
+
+        Assert.StartsWith("Wykryto uruchomioną przeglądarkę: Wykryto, że przeglądarka Google Chrome", Assert.Single(Messages))
+        Assert.True(File.Exists(kept))
+        Assert.Single(form.ListView1.Items)
+    End Sub
+
 End Class
