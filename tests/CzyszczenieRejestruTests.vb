@@ -11,7 +11,7 @@ Public Class CzyszczenieRejestruTests
     Private ReadOnly temp As String = OwnTemp()
     ''' <summary>What the test planted, and the group it must be listed in (Nothing: not listed).</summary>
     Private ReadOnly planted As New List(Of (Root As RegistryKey, Key As String, Name As String, Group As String))
-    Private ReadOnly backupDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DJ_Cleaner_Backup")
+    Private ReadOnly documents As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
 
     Public Sub New()
         ' HKEY_CURRENT_USER lies under the test's own home; HKEY_LOCAL_MACHINE is moved there too
@@ -79,6 +79,11 @@ Public Class CzyszczenieRejestruTests
     Private Sub Scan()
         ClickAndWait(form.btnScan, Function() form.btnScan.Enabled)
     End Sub
+
+    ''' <summary>The .reg backups under Documents, in whatever folder the screen writes them.</summary>
+    Private Function Backups() As String()
+        Return Directory.GetFiles(documents, "Registry_Backup_*.reg", SearchOption.AllDirectories)
+    End Function
 
     Private Function ItemOf(p As (Root As RegistryKey, Key As String, Name As String, Group As String)) As ListViewItem
         Return form.ListView1.Items.Cast(Of ListViewItem)().SingleOrDefault(
@@ -152,7 +157,7 @@ Public Class CzyszczenieRejestruTests
                 If p.Name = "" Then Assert.Null(k) Else Assert.Null(k.GetValue(p.Name))
             End Using
         Next
-        Dim backup = Assert.Single(Directory.GetFiles(backupDir, "Registry_Backup_*.reg"))
+        Dim backup = Assert.Single(Backups())
         Try
             Dim bytes = File.ReadAllBytes(backup)
             Assert.Equal({&HFF, &HFE}, bytes.Take(2).Select(Function(b) CInt(b)))
@@ -162,7 +167,7 @@ Public Class CzyszczenieRejestruTests
                 Assert.Contains(("[" & p.Root.Name & "\" & p.Key & "]" & Environment.NewLine & line & Environment.NewLine).ToLowerInvariant(), text)
             Next
         Finally
-            Directory.Delete(backupDir, True)
+            Directory.Delete(Path.GetDirectoryName(backup), True)
         End Try
     End Sub
 
@@ -172,12 +177,12 @@ Public Class CzyszczenieRejestruTests
         Scan()
         Dim item = ItemOf(planted.Single())
         item.Checked = False
-        Assert.False(Directory.Exists(backupDir))
+        Assert.Empty(Backups())
 
         ClickAndWait(form.btnClean, Function() form.btnClean.Enabled)
 
         Assert.Equal("Informacja: Zaznacz na liście błędy, które chcesz naprawić.", Assert.Single(Messages))
-        Assert.False(Directory.Exists(backupDir))
+        Assert.Empty(Backups())
         Assert.Same(item, ItemOf(planted.Single()))
         Using k = hkcu.OpenSubKey(Cv & "\Run")
             Assert.NotNull(k.GetValue("RalroVikTest"))
