@@ -21,7 +21,7 @@ Public Class CzyszczenieDomyslneTests
     End Sub
 
     Private Sub Scan()
-        ClickAndWait(form.btnScan, Function() form.btnScan.Enabled)
+        ClickAndWait(form.btnScan)
     End Sub
 
     <Fact>
@@ -56,7 +56,7 @@ Public Class CzyszczenieDomyslneTests
     End Sub
 
     Private Sub Clean(Optional answer As DialogResult = DialogResult.OK)
-        ClickAndWait(form.btnClean, Function() form.btnClean.Enabled, answer)
+        ClickAndWait(form.btnClean, answer)
     End Sub
 
     <Fact>

@@ -77,7 +77,7 @@ Public Class CzyszczenieRejestruTests
     End Sub
 
     Private Sub Scan()
-        ClickAndWait(form.btnScan, Function() form.btnScan.Enabled)
+        ClickAndWait(form.btnScan)
     End Sub
 
     ''' <summary>The .reg backups under Documents, in whatever folder the screen writes them.</summary>
@@ -149,7 +149,7 @@ Public Class CzyszczenieRejestruTests
             item.Checked = ownItems.Contains(item)
         Next
 
-        ClickAndWait(form.btnClean, Function() form.btnClean.Enabled)
+        ClickAndWait(form.btnClean)
 
         Assert.StartsWith("Czyszczenie zakończone: Naprawiono pomyślnie 12 wpisów rejestru!", Assert.Single(Messages))
         For Each p In own
@@ -179,7 +179,7 @@ Public Class CzyszczenieRejestruTests
         item.Checked = False
         Assert.Empty(Backups())
 
-        ClickAndWait(form.btnClean, Function() form.btnClean.Enabled)
+        ClickAndWait(form.btnClean)
 
         Assert.Equal("Informacja: Zaznacz na liście błędy, które chcesz naprawić.", Assert.Single(Messages))
         Assert.Empty(Backups())

@@ -13,10 +13,10 @@ Friend Module Ui
     Friend ReadOnly Messages As New List(Of String)
 
     ''' <summary>
-    ''' Clicks the button, then pumps messages until done() holds. Each MessageBox shown meanwhile
-    ''' is recorded in Messages and closed with answer.
+    ''' Clicks the button, then pumps messages until the job ends and the button is enabled again.
+    ''' Each MessageBox shown meanwhile is recorded in Messages and closed with answer.
     ''' </summary>
-    Friend Sub ClickAndWait(button As Button, done As Func(Of Boolean), Optional answer As DialogResult = DialogResult.OK)
+    Friend Sub ClickAndWait(button As Button, Optional answer As DialogResult = DialogResult.OK)
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Messages.Clear()
         Dim textField = GetType(MessageBox).GetNestedType("MessageBoxForm", BindingFlags.NonPublic).GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -32,12 +32,12 @@ Friend Module Ui
             timer.Start()
             button.PerformClick()
             Dim deadline = DateTime.Now.AddSeconds(60)
-            While Not done() AndAlso DateTime.Now < deadline
+            While Not button.Enabled AndAlso DateTime.Now < deadline
                 Application.DoEvents()
                 Thread.Sleep(10)
             End While
         End Using
-        Assert.True(done(), "The job did not end within a minute.")
+        Assert.True(button.Enabled, "The job did not end within a minute.")
     End Sub
 
     ''' <summary>
