@@ -206,10 +206,11 @@ Public Class Czyszczenie_domyslne
             psi.WindowStyle = System.Diagnostics.ProcessWindowStyle.Hidden
             psi.CreateNoWindow = True
 
-            Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
-            ' This blocks until PowerShell exits. It is called only inside Task.Run, so the UI
-            ' stays responsive.
-            p.WaitForExit()
+            Using p As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+                ' This blocks until PowerShell exits. It is called only inside Task.Run, so the UI
+                ' stays responsive.
+                p.WaitForExit()
+            End Using
         Catch ex As Exception
         End Try
     End Sub

@@ -133,35 +133,39 @@ Public Class Czyszczenie_rejestru
 
                 ' Pobieramy wszystkie identyfikatory poszczególnych rozszerzeń i typów plików (.txt, .mp3, .docx..)
                 For Each subKeyStr In classesKey.GetSubKeyNames()
-                    Using iconKey As RegistryKey = classesKey.OpenSubKey(subKeyStr & "\DefaultIcon", False)
-                        If iconKey IsNot Nothing Then
-                            Dim iconPathObj = iconKey.GetValue("")
-                            If iconPathObj IsNot Nothing Then
-                                Dim iconRawPath As String = iconPathObj.ToString()
-                                ' Windows często dodaje indeks ikony na końcu po przecinku np: "Ścieżka.exe",0
-                                If iconRawPath.Contains(",") Then
-                                    ' Example: "C:\App\app.exe",0 becomes "C:\App\app.exe" here,
-                                    ' and the quotes are stripped on the next line.
-                                    iconRawPath = iconRawPath.Substring(0, iconRawPath.IndexOf(","))
-                                End If
+                    Try
+                        Using iconKey As RegistryKey = classesKey.OpenSubKey(subKeyStr & "\DefaultIcon", False)
+                            If iconKey IsNot Nothing Then
+                                Dim iconPathObj = iconKey.GetValue("")
+                                If iconPathObj IsNot Nothing Then
+                                    Dim iconRawPath As String = iconPathObj.ToString()
+                                    ' Windows często dodaje indeks ikony na końcu po przecinku np: "Ścieżka.exe",0
+                                    If iconRawPath.Contains(",") Then
+                                        ' Example: "C:\App\app.exe",0 becomes "C:\App\app.exe" here,
+                                        ' and the quotes are stripped on the next line.
+                                        iconRawPath = iconRawPath.Substring(0, iconRawPath.IndexOf(","))
+                                    End If
 
-                                ' Bare names without a backslash, such as a DLL found through the
-                                ' system search path, are not checked, because File.Exists would
-                                ' resolve them against the working directory.
-                                Dim cleanIconPath = iconRawPath.Replace(Chr(34), "").Trim()
+                                    ' Bare names without a backslash, such as a DLL found through the
+                                    ' system search path, are not checked, because File.Exists would
+                                    ' resolve them against the working directory.
+                                    Dim cleanIconPath = iconRawPath.Replace(Chr(34), "").Trim()
 
-                                ' Sprawdzamy tylko pełne ścieżki zawierające folder
-                                If Not String.IsNullOrEmpty(cleanIconPath) AndAlso cleanIconPath.Contains("\") AndAlso Not File.Exists(cleanIconPath) Then
-                                    foundErrors.Add(New RegistryErrorInfo With {
-                                        .RegPath = iconKey.Name,
-                                        .ValueName = "",
-                                        .GroupName = "BadIcons",
-                                        .Description = "Brakujący plik ikony podglądu: " & cleanIconPath
-                                    })
+                                    ' Sprawdzamy tylko pełne ścieżki zawierające folder
+                                    If Not String.IsNullOrEmpty(cleanIconPath) AndAlso cleanIconPath.Contains("\") AndAlso Not File.Exists(cleanIconPath) Then
+                                        foundErrors.Add(New RegistryErrorInfo With {
+                                            .RegPath = iconKey.Name,
+                                            .ValueName = "",
+                                            .GroupName = "BadIcons",
+                                            .Description = "Brakujący plik ikony podglądu: " & cleanIconPath
+                                        })
+                                    End If
                                 End If
                             End If
-                        End If
-                    End Using
+                        End Using
+                    Catch
+                        ' Klasa, której nie da się otworzyć, jest pomijana, a skanowanie trwa dalej.
+                    End Try
                 Next
             End Using
         Catch
@@ -410,9 +414,9 @@ Public Class Czyszczenie_rejestru
         Using helpKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Help", False)
             If helpKey IsNot Nothing Then
                 For Each valName In helpKey.GetValueNames()
-                    ' Value names here are taken as file paths, and File.Exists resolves a name
-                    ' without a folder against the working directory.
-                    If Not File.Exists(valName) Then
+                    ' A value name here is a help file's name and its data the folder that holds
+                    ' it. A name with a full path is checked as it is.
+                    If Not File.Exists(Path.Combine(If(helpKey.GetValue(valName), "").ToString(), valName)) Then
                         foundErrors.Add(New RegistryErrorInfo With {
                             .RegPath = helpKey.Name,
                             .ValueName = valName,
@@ -519,16 +523,24 @@ Public Class Czyszczenie_rejestru
             Sub()
 
                 ' 1. Autostart (HKCU i HKLM)
-                SkanujAutostart(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False))
-                SkanujAutostart(Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False))
+                Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False)
+                    SkanujAutostart(key)
+                End Using
+                Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False)
+                    SkanujAutostart(key)
+                End Using
 
 
                 AktualizujStanSkanowania(15, "Skanowanie ścieżek deinstalacji...")
                 ' Pozostałości po deinstalacji (również programy 32-bitowe)
-                SkanujUninstall(Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall", False))
+                Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Uninstall", False)
+                    SkanujUninstall(key)
+                End Using
                 ' The 32-bit Uninstall view under Wow6432Node is scanned as a second key. Its
                 ' entries keep that path in RegPath.
-                SkanujUninstall(Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall", False))
+                Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall", False)
+                    SkanujUninstall(key)
+                End Using
 
                 AktualizujStanSkanowania(30, "Skanowanie brakujących bibliotek DLL...")
                 SkanujSharedDlls()
@@ -617,14 +629,18 @@ Public Class Czyszczenie_rejestru
 
                 For Each item In checkedErrors
                     sb.AppendLine()
-                    ' Each entry becomes a key header followed by one line for the value name. An
-                    ' empty ValueName is written as @, the .reg syntax for the default value.
+                    ' Each entry becomes a key header followed by the data it holds now, so that
+                    ' importing the file brings back what the cleanup deletes. An empty ValueName
+                    ' stands for the whole key, so all its values are written.
                     sb.AppendLine($"[{item.RegPath}]")
-                    If String.IsNullOrEmpty(item.ValueName) Then
-                        sb.AppendLine("@=-") ' Wartość domyślna
-                    Else
-                        sb.AppendLine($"""{item.ValueName}""=-") ' Wartość nazwana
-                    End If
+                    Dim root = If(item.RegPath.StartsWith("HKEY_LOCAL_MACHINE"), Registry.LocalMachine, Registry.CurrentUser)
+                    Using key As RegistryKey = root.OpenSubKey(item.RegPath.Substring(item.RegPath.IndexOf("\"c) + 1), False)
+                        If key IsNot Nothing Then
+                            For Each valName In If(String.IsNullOrEmpty(item.ValueName), key.GetValueNames(), {item.ValueName})
+                                If key.GetValue(valName) IsNot Nothing Then sb.AppendLine(WpisReg(key, valName))
+                            Next
+                        End If
+                    End Using
                 Next
 
                 ' The .reg format with the "Windows Registry Editor Version 5.00" header is read
@@ -706,6 +722,24 @@ Public Class Czyszczenie_rejestru
         foundErrors.Clear()
         btnClean.Enabled = True
     End Sub
+
+    ' Jedna wartość w składni pliku .reg, np. "Nazwa"="C:\\App\\app.exe" (@ to wartość domyślna)
+    Private Function WpisReg(key As RegistryKey, valName As String) As String
+        Dim cytat = Function(t As String) """" & t.Replace("\", "\\").Replace("""", "\""") & """"
+        Dim nazwa = If(valName = "", "@", cytat(valName))
+        Dim value = key.GetValue(valName, Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames)
+        Dim kind = key.GetValueKind(valName)
+        Dim bytes As Byte()
+        Select Case kind
+            Case RegistryValueKind.String : Return nazwa & "=" & cytat(value.ToString())
+            Case RegistryValueKind.DWord : Return nazwa & "=dword:" & CInt(value).ToString("x8")
+            Case RegistryValueKind.ExpandString : bytes = Encoding.Unicode.GetBytes(value & vbNullChar)
+            Case RegistryValueKind.MultiString : bytes = Encoding.Unicode.GetBytes(String.Join(vbNullChar, CType(value, String())) & vbNullChar & vbNullChar)
+            Case RegistryValueKind.QWord : bytes = BitConverter.GetBytes(CLng(value))
+            Case Else : bytes = CType(value, Byte())
+        End Select
+        Return nazwa & "=hex" & If(kind = RegistryValueKind.Binary, "", $"({CInt(kind):x})") & ":" & String.Join(",", bytes.Select(Function(b) b.ToString("x2")))
+    End Function
 
     ''' <summary>
     ''' Carries one finding from a scanner to the list and then to the cleaner. RegPath is a full

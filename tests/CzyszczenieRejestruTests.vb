@@ -74,6 +74,8 @@ Public Class CzyszczenieRejestruTests
         Plant(hklm, Cv & "\App Paths\RalroVikTest_Jest.exe", "", Present("jest.exe"), Nothing)
         Plant(hkcu, "Software\Classes\RalroVikTest.IkonaJest\DefaultIcon", "", Present("ikona.dll").Replace("/"c, "\"c) & ",0", Nothing)
         Plant(hkcu, "Software\Classes\RalroVikTest.IkonaBezFolderu\DefaultIcon", "", "ralrovik-brak.dll,0", Nothing)
+        Dim pomoc = Present("pomoc.chm")
+        Plant(hklm, Cv & "\Help", Path.GetFileName(pomoc), Path.GetDirectoryName(pomoc), Nothing)
     End Sub
 
     Private Sub Scan()
@@ -148,6 +150,10 @@ Public Class CzyszczenieRejestruTests
         For Each item As ListViewItem In form.ListView1.Items
             item.Checked = ownItems.Contains(item)
         Next
+        ' The backup holds each entry's data in .reg syntax, so that importing it restores them.
+        Dim cytat = Function(t As String) """" & t.Replace("\", "\\").Replace("""", "\""") & """"
+        Dim entries = own.Select(Function(p) "[" & p.Root.Name & "\" & p.Key & "]" & Environment.NewLine & If(p.Name = "", "@", cytat(p.Name)) & "=" &
+            cytat(p.Root.OpenSubKey(p.Key).GetValue(p.Name).ToString()) & Environment.NewLine).ToList()
 
         ClickAndWait(form.btnClean)
 
@@ -162,10 +168,7 @@ Public Class CzyszczenieRejestruTests
             Dim bytes = File.ReadAllBytes(backup)
             Assert.Equal({&HFF, &HFE}, bytes.Take(2).Select(Function(b) CInt(b)))
             Dim text = Encoding.Unicode.GetString(bytes).ToLowerInvariant()
-            For Each p In own
-                Dim line = If(p.Name = "", "@=-", """" & p.Name & """=-")
-                Assert.Contains(("[" & p.Root.Name & "\" & p.Key & "]" & Environment.NewLine & line & Environment.NewLine).ToLowerInvariant(), text)
-            Next
+            Assert.All(entries, Sub(entry) Assert.Contains(entry.ToLowerInvariant(), text))
         Finally
             Directory.Delete(Path.GetDirectoryName(backup), True)
         End Try
