@@ -167,7 +167,7 @@ Public Class Czyszczenie_domyslne
     End Sub
 
     ' --- KILLER PRZEGLĄDARKI ---
-    Private Function ZbyjProcesPrzegladarki(processName As String, displayName As String) As Boolean
+    Private Function ZabijProcesPrzegladarki(processName As String, displayName As String) As Boolean
         Dim procs = System.Diagnostics.Process.GetProcessesByName(processName)
         If procs.Length > 0 Then
             Dim result = MessageBox.Show($"Wykryto, że przeglądarka {displayName} jest aktualnie uruchomiona." & vbCrLf &
@@ -313,13 +313,13 @@ Public Class Czyszczenie_domyslne
 
     Private Async Sub BtnClean_Click(sender As Object, e As EventArgs) Handles btnClean.Click
         ' Sprawdzenie programów
-        If chkChrome.Checked AndAlso Not ZbyjProcesPrzegladarki("chrome", "Google Chrome") Then Return
-        If chkEdge.Checked AndAlso Not ZbyjProcesPrzegladarki("msedge", "Microsoft Edge") Then Return
-        If chkFirefox.Checked AndAlso Not ZbyjProcesPrzegladarki("firefox", "Mozilla Firefox") Then Return
+        If chkChrome.Checked AndAlso Not ZabijProcesPrzegladarki("chrome", "Google Chrome") Then Return
+        If chkEdge.Checked AndAlso Not ZabijProcesPrzegladarki("msedge", "Microsoft Edge") Then Return
+        If chkFirefox.Checked AndAlso Not ZabijProcesPrzegladarki("firefox", "Mozilla Firefox") Then Return
         ' Or, unlike OrElse, evaluates both sides, so both the Opera and the Opera GX prompts are
         ' always shown. Cancel on either one aborts the whole clean.
-        If chkOpera.Checked AndAlso (Not ZbyjProcesPrzegladarki("opera", "Opera") Or Not ZbyjProcesPrzegladarki("opera_gx", "Opera GX")) Then Return
-        If chkBrave.Checked AndAlso Not ZbyjProcesPrzegladarki("brave", "Brave Browser") Then Return
+        If chkOpera.Checked AndAlso (Not ZabijProcesPrzegladarki("opera", "Opera") Or Not ZabijProcesPrzegladarki("opera_gx", "Opera GX")) Then Return
+        If chkBrave.Checked AndAlso Not ZabijProcesPrzegladarki("brave", "Brave Browser") Then Return
 
         Dim deletedFiles As Integer = 0
         Dim skippedFiles As Integer = 0
