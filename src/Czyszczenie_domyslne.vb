@@ -124,10 +124,9 @@ Public Class Czyszczenie_domyslne
                         ' thread, while localItems goes on being reused for the next batch.
                         Dim tempItems = localItems.ToArray()
                         localItems.Clear()
-                        Dim count As Integer = tempItems.Length
                         Invoke(Sub()
                                    ListView1.Items.AddRange(tempItems)
-                                   Dim newVal As Integer = ProgressBar1.Value + count
+                                   Dim newVal As Integer = ProgressBar1.Value + tempItems.Length
                                    ' The scan pass works out its own cutoff later than the count
                                    ' pass did. More files can qualify by then, so the sum can
                                    ' exceed Maximum and is clamped here.
@@ -144,10 +143,9 @@ Public Class Czyszczenie_domyslne
 
             If localItems.Count > 0 Then
                 Dim tempItems = localItems.ToArray()
-                Dim count As Integer = tempItems.Length
                 Invoke(Sub()
                            ListView1.Items.AddRange(tempItems)
-                           Dim newVal As Integer = ProgressBar1.Value + count
+                           Dim newVal As Integer = ProgressBar1.Value + tempItems.Length
                            If newVal <= ProgressBar1.Maximum Then
                                ProgressBar1.Value = newVal
                            Else

@@ -600,8 +600,7 @@ Public Class Czyszczenie_rejestru
         Dim checkedErrors As New List(Of RegistryErrorInfo)()
 
         For Each item As ListViewItem In ListView1.CheckedItems
-            Dim regInfo As RegistryErrorInfo = CType(item.Tag, RegistryErrorInfo)
-            checkedErrors.Add(regInfo)
+            checkedErrors.Add(CType(item.Tag, RegistryErrorInfo))
         Next
 
         ' An empty selection returns before the backup folder is created or any file is written.
