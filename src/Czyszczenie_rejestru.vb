@@ -149,7 +149,7 @@ Public Class Czyszczenie_rejestru
                                     ' Bare names without a backslash, such as a DLL found through the
                                     ' system search path, are not checked, because File.Exists would
                                     ' resolve them against the working directory.
-                                    Dim cleanIconPath = iconRawPath.Replace(Chr(34), "").Trim()
+                                    Dim cleanIconPath = iconRawPath.Replace(ControlChars.Quote, "").Trim()
 
                                     ' Sprawdzamy tylko pełne ścieżki zawierające folder
                                     If Not String.IsNullOrEmpty(cleanIconPath) AndAlso cleanIconPath.Contains("\") AndAlso Not File.Exists(cleanIconPath) Then
@@ -186,7 +186,7 @@ Public Class Czyszczenie_rejestru
                             If soundKey IsNot Nothing Then
                                 Dim wavPathObj = soundKey.GetValue("")
                                 If wavPathObj IsNot Nothing AndAlso Not String.IsNullOrEmpty(wavPathObj.ToString()) Then
-                                    Dim wavPathRaw = wavPathObj.ToString().Replace(Chr(34), "").Trim()
+                                    Dim wavPathRaw = wavPathObj.ToString().Replace(ControlChars.Quote, "").Trim()
                                     ' Only paths ending in .wav are checked. Other event sounds
                                     ' and empty values are never reported.
                                     If wavPathRaw.ToLower().EndsWith(".wav") AndAlso Not File.Exists(wavPathRaw) Then
@@ -250,7 +250,7 @@ Public Class Czyszczenie_rejestru
                     ' is dropped by CzyToIgnorowanaŚcieżka before Directory.Exists runs.
                     Dim locationObj = subK.GetValue("InstallLocation")
                     If locationObj IsNot Nothing Then
-                        Dim location = locationObj.ToString().Replace(Chr(34), "").Trim()
+                        Dim location = locationObj.ToString().Replace(ControlChars.Quote, "").Trim()
 
                         ' Pomijanie ignorowanych ścieżek
                         If CzyToIgnorowanaŚcieżka(location) Then Continue For
@@ -389,7 +389,7 @@ Public Class Czyszczenie_rejestru
                         If binPathObj IsNot Nothing Then
                             ' ieexec and any subkey containing "edge" are skipped even when their
                             ' target is missing.
-                            Dim binPath As String = binPathObj.ToString().Replace(Chr(34), "").Trim()
+                            Dim binPath As String = binPathObj.ToString().Replace(ControlChars.Quote, "").Trim()
                             ' Ignorowanie ieexec i msedge.exe
                             If subKeyStr.IndexOf("ieexec", StringComparison.OrdinalIgnoreCase) >= 0 OrElse subKeyStr.IndexOf("edge", StringComparison.OrdinalIgnoreCase) >= 0 Then
                                 Continue For
@@ -500,10 +500,10 @@ Public Class Czyszczenie_rejestru
         ' Example: C:\Tools\x.exe -silent cuts after the four characters of ".exe" and gives
         ' C:\Tools\x.exe. Without ".exe", the whole string, less its quotes, is used as the path.
         If exeIdx <> -1 Then
-            Return rawPath.Substring(0, exeIdx + 4).Replace(Chr(34), "").Trim()
+            Return rawPath.Substring(0, exeIdx + 4).Replace(ControlChars.Quote, "").Trim()
         End If
 
-        Return rawPath.Replace(Chr(34), "").Trim()
+        Return rawPath.Replace(ControlChars.Quote, "").Trim()
     End Function
 
     ' --- Przycisk Skanowania ---
