@@ -12,7 +12,7 @@ Public Class Czyszczenie_rejestru
     Private lvGroups As New Dictionary(Of String, ListViewGroup)()
 
     Private Sub Czyszczenie_rejestru_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' 1. LOGIKA STYLOWANIA PRZYCISKÓW
+        ' LOGIKA STYLOWANIA PRZYCISKÓW
         ' Wyłączamy domyślny styl systemowy, aby móc nadpisać kolory
         btnScan.FlatStyle = FlatStyle.Flat
         btnClean.FlatStyle = FlatStyle.Flat
@@ -37,14 +37,14 @@ Public Class Czyszczenie_rejestru
         btnClean.FlatAppearance.MouseDownBackColor = pressedColor
 
 
-        ' 2. KONFIGURACJA LISTVIEW
+        ' KONFIGURACJA LISTVIEW
         ListView1.View = View.Details
         ListView1.FullRowSelect = True
         ListView1.GridLines = False
         ListView1.CheckBoxes = True
 
 
-        ' 3. WYCZYSZCZENIE I ZRESETOWANIE KOLUMN
+        ' WYCZYSZCZENIE I ZRESETOWANIE KOLUMN
         ListView1.Columns.Clear()
         ' Column order is path, value name, description, which matches the subitems added in
         ' BtnScan_Click.
@@ -53,7 +53,7 @@ Public Class Czyszczenie_rejestru
         ListView1.Columns.Add("Szczegóły błędu", 300)
 
 
-        ' 4. INICJALIZACJA KOLEKCJI GRUP
+        ' INICJALIZACJA KOLEKCJI GRUP
         lvGroups.Clear()
         ' Both collections are cleared first, so a second Load does not hit duplicate keys in
         ' lvGroups.Add.
@@ -69,7 +69,7 @@ Public Class Czyszczenie_rejestru
         lvGroups.Add("HelpFiles", New ListViewGroup("HelpFiles", "Błędne lokalizacje plików pomocy"))
         lvGroups.Add("Installer", New ListViewGroup("Installer", "Osierocone wpisy instalatorów"))
 
-        ' Nowe grupy: Historia i Prywatność
+        ' Grupy: Historia i Prywatność
         lvGroups.Add("MRULists", New ListViewGroup("MRULists", "Historie otwieranych plików i list MRU (Prywatność)"))
         lvGroups.Add("BadIcons", New ListViewGroup("BadIcons", "Błędne ścieżki do ikon domyślnych (DefaultIcon)"))
         lvGroups.Add("SoundSchemes", New ListViewGroup("SoundSchemes", "Nieistniejące pliki dźwięków systemowych (.wav)"))
@@ -522,7 +522,7 @@ Public Class Czyszczenie_rejestru
         Await Task.Run(
             Sub()
 
-                ' 1. Autostart (HKCU i HKLM)
+                ' Autostart (HKCU i HKLM)
                 Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False)
                     SkanujAutostart(key)
                 End Using
@@ -558,7 +558,7 @@ Public Class Czyszczenie_rejestru
                 AktualizujStanSkanowania(75, "Skanowanie plików pomocy i instalatorów...")
                 SkanujHelpAndInstaller()
 
-                ' Nowe moduły Prywatności i Estetyki
+                ' Moduły Prywatności i Estetyki
                 AktualizujStanSkanowania(85, "Skanowanie list historii i MRU...")
                 SkanujMRULists()
 
@@ -618,7 +618,7 @@ Public Class Czyszczenie_rejestru
         ' to the same file.
         Dim backupFile = Path.Combine(backupDir, $"Registry_Backup_{DateTime.Now:yyyyMMdd_HHmmss}.reg")
 
-        ' 1. Zapis pliku .reg z zaznaczonymi wpisami
+        ' Zapis pliku .reg z zaznaczonymi wpisami
         Await Task.Run(
             Sub()
                 Dim sb As New StringBuilder()
@@ -650,7 +650,7 @@ Public Class Czyszczenie_rejestru
         lblStatus.Text = "Naprawianie rejestru..."
         Dim successCount As Integer = 0
 
-        ' 2. Usuwanie wpisów z rejestru
+        ' Usuwanie wpisów z rejestru
         Await Task.Run(
            Sub()
                For Each errEntry In checkedErrors
